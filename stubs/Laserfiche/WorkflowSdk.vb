@@ -16,8 +16,6 @@ Imports Laserfiche.Workflow.Activities.Design
 Namespace System.Workflow.ComponentModel
 
     Public Enum ActivityExecutionStatus
-        Initialized
-        Executing
         Closed
     End Enum
 
