@@ -50,11 +50,12 @@ Public Class LicenseDialog
             For Each name In Assembly.GetExecutingAssembly().GetManifestResourceNames()
                 ' Same suffix match as the activity's resolver.
                 If (name.EndsWith("LogicNP.CryptoLicensing.dll")) Then
-                    Dim manifestStream As Stream = Assembly.GetExecutingAssembly(). _
+                    Using manifestStream As Stream = Assembly.GetExecutingAssembly(). _
                     GetManifestResourceStream(name)
-                    Dim data(CInt(manifestStream.Length)) As Byte
-                    manifestStream.Read(data, 0, data.Length)
-                    Return Assembly.Load(data)
+                        Dim data(CInt(manifestStream.Length)) As Byte
+                        manifestStream.Read(data, 0, data.Length)
+                        Return Assembly.Load(data)
+                    End Using
                 End If
             Next
         End If

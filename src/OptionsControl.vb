@@ -40,10 +40,11 @@ Public Class OptionsControl
         If (Not Context Is Nothing) Then
             Me.SuspendLayout()
             Try
-                _options = ObjectSerializer.Deserialize(Of ActivityOptions)(Value)
-                ' Cleared before the controls are set, because setting them raises change events
-                ' whose handlers would otherwise save a half-loaded state back into Value.
+                ' Cleared before the options are read and the controls are set, because setting
+                ' them raises change events whose handlers would otherwise save a half-loaded state
+                ' back into Value.
                 _availableForEdit = False
+                _options = ObjectSerializer.Deserialize(Of ActivityOptions)(Value)
 
                 PageRangeTextboxEditControl.ShowTokenButton = True
                 PageRangeTextboxEditControl.Context = Context

@@ -60,12 +60,13 @@ Public Class RetrieveStickyNoteTextActivity
             For Each name In Assembly.GetExecutingAssembly().GetManifestResourceNames()
                 ' Matched by suffix because manifest resource names carry a namespace prefix.
                 If (name.EndsWith("LogicNP.CryptoLicensing.dll")) Then
-                    Dim manifestStream As Stream = Assembly.GetExecutingAssembly(). _
+                    Using manifestStream As Stream = Assembly.GetExecutingAssembly(). _
                     GetManifestResourceStream(name)
-                    Dim data(CInt(manifestStream.Length)) As Byte
-                    manifestStream.Read(data, 0, data.Length)
-                    ' Loaded from bytes, so the resulting assembly has no file location on disk.
-                    Return Assembly.Load(data)
+                        Dim data(CInt(manifestStream.Length)) As Byte
+                        manifestStream.Read(data, 0, data.Length)
+                        ' Loaded from bytes, so the resulting assembly has no file location on disk.
+                        Return Assembly.Load(data)
+                    End Using
                 End If
             Next
         End If
@@ -129,17 +130,18 @@ Public Class RetrieveStickyNoteTextActivity
 
         Using myConnection As ConnectionWrapper = executionContext.OpenConnectionRA92
 
+            Dim license As CryptoLicense = Nothing
+            Dim sourceDocInfo As DocumentInfo = Nothing
             ' Licence, entry type, page range and token errors all land in the Catch below rather
             ' than faulting the workflow.
             Try
 
                 'Create activity license
-                Dim license As CryptoLicense = ActivityLicense.CreateLicense
+                license = ActivityLicense.CreateLicense
 
                 Dim session As Session = myConnection.Connection
                 Dim options As ActivityOptions = ObjectSerializer.Deserialize(Of ActivityOptions)(CStr(Me.Options))
                 Dim startingEntry As LaserficheEntryInfo = Me.GetEntryInformation(executionContext)
-                Dim sourceDocInfo As DocumentInfo
                 Dim pageRange As PageRange
                 Dim stickyNotes As New List(Of String)
 
@@ -204,6 +206,9 @@ Public Class RetrieveStickyNoteTextActivity
                 sourceDocInfo.Dispose()
 
             Catch ex As Exception
+                'Dispose objects that were created before the failure
+                If license IsNot Nothing Then license.Dispose()
+                If sourceDocInfo IsNot Nothing Then sourceDocInfo.Dispose()
                 Me.TrackError(ex)
                 ' This path skips MyBase.Execute.
                 Return ActivityExecutionStatus.Closed
