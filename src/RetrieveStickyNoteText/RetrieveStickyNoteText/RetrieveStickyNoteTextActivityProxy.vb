@@ -23,7 +23,7 @@ Namespace RetrieveStickyNoteText.RetrieveStickyNoteText
     Public Class RetrieveStickyNoteTextActivityProxy
         Inherits CustomSingleEntryActivityProxy
 
-#Region ""
+#Region "Property Names"
 
         ''' <summary>
         ''' These names are the keys for GetProperty, SetProperty, Publish, serialization and
