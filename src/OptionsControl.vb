@@ -16,7 +16,7 @@ Public Class OptionsControl
     ''' <summary>
     ''' Click, unlike CheckedChanged, is not raised when UpdatePanel sets Checked in code.
     ''' </summary>
-    Private Sub PublicTypeCheckBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublicTypeCheckBox.Click, ProtectedTypeCheckBox.Click
+    Private Sub TypeCheckBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublicTypeCheckBox.Click, ProtectedTypeCheckBox.Click
         If _availableForEdit = True Then
             SaveValue()
         End If
